@@ -43,11 +43,8 @@ Public Class Testgridsorting
 
     For i As Integer = 0 To TableNumRows - 1
 
-    Dim Temp_Element As HtmlTableRow = grd.MasterTable.Rows(i)
     ' Index 1 is the second cell of each row; a row with fewer cells throws.
-    Dim Element_to_get_value As HtmlTableCell = Temp_Element.Cells(TableColHeader)
-
-     Dim ColHeaderValue As String = Element_to_get_value.InnerText
+    Dim ColHeaderValue As String = grd.MasterTable.Rows(i).Cells(TableColHeader).InnerText
      ExpectedColumnValues.Add(ColHeaderValue)
      ActualColumnValues.Add(ColHeaderValue)
 
