@@ -36,7 +36,7 @@ Public Class Testgridsorting
     Dim TableNumRows As Integer = grd.MasterTable.Rows.Count
 
     'Get the column cells to start with 
-    Dim TableColHeader As Integer = 1
+    Dim ColumnIndex As Integer = 1
 
     Dim ActualColumnValues As New List(Of String)()
     Dim ExpectedColumnValues As New List(Of String)()
@@ -44,9 +44,9 @@ Public Class Testgridsorting
     For i As Integer = 0 To TableNumRows - 1
 
     ' Index 1 is the second cell of each row; a row with fewer cells throws.
-    Dim ColHeaderValue As String = grd.MasterTable.Rows(i).Cells(TableColHeader).InnerText
-     ExpectedColumnValues.Add(ColHeaderValue)
-     ActualColumnValues.Add(ColHeaderValue)
+    Dim CellValue As String = grd.MasterTable.Rows(i).Cells(ColumnIndex).InnerText
+     ExpectedColumnValues.Add(CellValue)
+     ActualColumnValues.Add(CellValue)
 
     Next
 
